@@ -8,16 +8,6 @@ Imports System.IO
 Imports System.Reflection
 
 Module mdlStd
-    'API宣言
-    Declare Function GetPrivateProfileString Lib "kernel32" _
-         Alias "GetPrivateProfileStringA" _
-    (ByVal lpApplicationName As String, _
-     ByVal lpKeyName As String, _
-     ByVal lpDefault As String, _
-     ByVal lpReturnedString As System.Text.StringBuilder, _
-     ByVal nSize As UInt32, _
-     ByVal lpFileName As String) As UInt32
-
     Public pbl_strAppPath As String = mdlStd.GetAppPath         'アップデート自信のパス
     Public pbl_strAppNameDefault As String = "SelmeRix"             'アプリケーション名称（デフォルト）
     Public pbl_strQrEventAppPath As String                      'QREvent.exeのあるパス

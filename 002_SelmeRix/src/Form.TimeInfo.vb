@@ -91,7 +91,6 @@ Public Class frmInfo
 		Me.Region = Reg
 		'使用したリソースを解放する
 		myPath.Dispose()
-		Reg.Dispose()
 
 		'ウィンドウを一番手前にする
 		TopMost = True

@@ -374,16 +374,6 @@ Module mdlStd
       Public Bottom As Int32
    End Structure
 
-   ''' <summary>
-   ''' The A variants pass strings in the system ANSI code page. nSize is the buffer length in
-   ''' characters, so with the 512-capacity buffers used here a longer value comes back cut to 511
-   ''' characters. A missing key or file returns lpDefault.
-   ''' </summary>
-   Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As StringBuilder, ByVal nSize As UInt32, ByVal lpFileName As String) As UInt32
-   Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As UInt32
-   Public Declare Function FindWindowEx Lib "user32" Alias "FindWindowExA" (ByVal hwndParent As Int32, ByVal hwndChildAfter As Int32, ByVal lpszClass As String, ByVal lpszWindow As String) As Int32
-   Public Declare Function GetWindowRect Lib "user32" Alias "GetWindowRect" (ByVal hwnd As Int32, ByRef lpRect As RECT) As Int32
-
 #End Region
 
 #Region " [Ini]                                    米 Added/Extra "
