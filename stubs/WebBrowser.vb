@@ -99,14 +99,16 @@ Namespace AxSHDocVw
 
         ''' <summary>Prints whole lines of strPrintRest until the page is full.</summary>
         Private Sub PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
-            Dim sngY As Single = e.MarginBounds.Top
+            ' Drawn in points (MarginBounds is in 1/100 inch): Mono draws text 100/72 too large in the default unit.
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            Dim rectArea As New RectangleF(e.MarginBounds.X * 0.72!, e.MarginBounds.Y * 0.72!, e.MarginBounds.Width * 0.72!, e.MarginBounds.Height * 0.72!)
+            Dim sngY As Single = rectArea.Top
             Do While strPrintRest <> ""
                 Dim strLine As String = strPrintRest.Substring(0, strPrintRest.IndexOf(vbLf))
-                Dim sngHeight As Single = e.Graphics.MeasureString(strLine, Font, e.MarginBounds.Width).Height
+                Dim sngHeight As Single = e.Graphics.MeasureString(strLine, Font, CInt(rectArea.Width)).Height
                 ' A line that does not fit goes to the next page, unless the page is still empty.
-                If sngY + sngHeight > e.MarginBounds.Bottom AndAlso sngY > e.MarginBounds.Top Then Exit Do
-                ' The rectangle reaches the margin's bottom: Mono drops text drawn in one just its own height.
-                e.Graphics.DrawString(strLine, Font, Brushes.Black, New RectangleF(e.MarginBounds.Left, sngY, e.MarginBounds.Width, e.MarginBounds.Bottom - sngY))
+                If sngY + sngHeight > rectArea.Bottom AndAlso sngY > rectArea.Top Then Exit Do
+                e.Graphics.DrawString(strLine, Font, Brushes.Black, New RectangleF(rectArea.Left, sngY, rectArea.Width, sngHeight))
                 sngY += sngHeight
                 strPrintRest = strPrintRest.Substring(strLine.Length + 1)
             Loop

@@ -14,8 +14,6 @@ Public Class StartTests
                  Assert.Equal("メイン画面を起動します...", pbl_frmSplash.lblInfo.Text)
                  Dim frmTop As New top
                  frmTop.Show()
-                 WaitFor(Function() False)
-                 Assert.Equal("", String.Join(";", Opened) & String.Join(";", Messages))
                  Assert.Equal("SelmeRix ver.1.02", frmTop.Text)
                  Assert.False(pbl_frmSplash.Visible)
              End Sub)

@@ -28,6 +28,7 @@ Public Module TestEnv
             prv_started = True
             StubServer.Server.Start(Www, 18080, 12525, 12110)
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:18080")
+            Net.ServicePointManager.DefaultConnectionLimit = 100
             Environment.SetEnvironmentVariable("SATMAIL_SMTP", "127.0.0.1:12525")
             Environment.SetEnvironmentVariable("SATMAIL_POP", "127.0.0.1:12110")
             Dim ui As New Thread(AddressOf UiLoop)

@@ -47,10 +47,10 @@ Public Class frmMain
         Me.Close()
     End Sub
 
-    ' Shows the step in the label at once and writes it to the log.
+    ' Shows the step in the label, lets the window paint it, and writes it to the log.
     Private Sub ShowStep(ByVal val_objLog As clsLog, ByVal val_strStep As String)
         Label1.Text = val_strStep
-        Label1.Refresh()
+        Application.DoEvents()
         val_objLog.Add(val_strStep)
     End Sub
 

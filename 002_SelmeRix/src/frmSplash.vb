@@ -14,4 +14,14 @@ Public Class frmSplash
 		InitializeComponent()
 		
 	End Sub
+
+	''' <summary>
+	''' ShowInfo calls Refresh while start-up keeps the UI thread busy. Under Mono, Refresh alone
+	''' does not map or paint the window and its labels then, so the pending messages are handled
+	''' here too.
+	''' </summary>
+	Public Overrides Sub Refresh()
+		MyBase.Refresh()
+		Application.DoEvents()
+	End Sub
 End Class

@@ -28,12 +28,12 @@ Partial Class frmWEBTC
         '
         Me.AxWebBrowser1.Enabled = True
         Me.AxWebBrowser1.Location = New System.Drawing.Point(8, 48)
-        Me.AxWebBrowser1.Size = New System.Drawing.Size(1000, 630)
+        Me.AxWebBrowser1.Size = New System.Drawing.Size(784, 544)
         Me.AxWebBrowser1.TabIndex = 1
         '
         'Button1
         '
-        Me.Button1.Location = New System.Drawing.Point(888, 8)
+        Me.Button1.Location = New System.Drawing.Point(672, 8)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(120, 32)
         Me.Button1.TabIndex = 0
@@ -42,7 +42,7 @@ Partial Class frmWEBTC
         'frmWEBTC
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
-        Me.ClientSize = New System.Drawing.Size(1016, 686)
+        Me.ClientSize = New System.Drawing.Size(800, 600)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.AxWebBrowser1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
