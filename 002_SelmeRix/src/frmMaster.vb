@@ -301,8 +301,11 @@ ks:         img = New Bitmap(QRMakeUp(clsEncode.DecryptString(QRID(i), "DECRYPTI
                 X1 = PageWid / 210 * (105 + CardNameX)
             End If
             Y1 = PageHei / 297 * (11 + 55 * Int(iCount / 2) + CardNameY)
+            ' Mono draws printer text 100/72 too large and too far out, so the name is scaled back.
+            e.Graphics.ScaleTransform(0.72F, 0.72F)
             e.Graphics.DrawString(clsEncode.DecryptString(QRName(i), "DECRYPTION_KEY_PLACEHOLDER"), prtFnt, _
                                     CardColor, X1, Y1)
+            e.Graphics.ResetTransform()
 
             img.Dispose()
             iCount = iCount + 1
@@ -335,7 +338,7 @@ yl:     Next
         QR.ForeColor = Color.Black
         ' The file name depends only on the ID and type, so a later encode for the same ID
         ' replaces the file.
-        Dim fPath As String = pbl_strAppPath & "\qrimg\qr" & motoID & PictType
+        Dim fPath As String = System.IO.Path.Combine(pbl_strAppPath, "qrimg", "qr" & motoID & PictType)
         QR.EncodeData(1, 0, False, -1, 3, PrtStr, fPath, False, 255, 255)
         QRMakeUp = fPath
     End Function
