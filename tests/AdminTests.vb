@@ -25,6 +25,10 @@ Public Class AdminTests
         OnUi(Sub()
                  Dim frmTop As top = OpenTop()
                  Dim blnKept As Boolean, strPage As String = Nothing, strIniAtLogin As String = Nothing
+                 Dim strPdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+                 Directory.CreateDirectory(strPdf)
+                 Dim intPdfs As Integer = Directory.GetFiles(strPdf).Length
+                 Dialogs("DialogForm") = Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
                  ' Run from the dialog's own message loop, so the dialogs they open are answered.
                  Dialogs("mstQR") = Sub(f) f.BeginInvoke(New MethodInvoker(
                      Sub()
@@ -43,6 +47,8 @@ Public Class AdminTests
                          WritePrivateProfileString("General", "MotoMise", "0", prv_strIni)
                          m.AxWebBrowser1.Navigate("http://service.example/msel.htm?5")
                          Click(m, "Button3")
+                         Click(m, "Button5")
+                         Click(m, "Button2")
                          Click(m, "Button1")
                      End Sub))
                  Click(frmTop, "Button1")
@@ -52,6 +58,9 @@ Public Class AdminTests
                  Assert.Contains("MotoMise=5", strIniAtLogin)
                  Assert.Contains("設定が完了しました", Messages)
                  Assert.Contains("MotoMise=5", File.ReadAllText(prv_strIni))
+                 ' 画面印刷 on the admin page printed it.
+                 WaitFor(Function() Directory.GetFiles(strPdf).Length > intPdfs)
+                 Assert.True(Directory.GetFiles(strPdf).Length > intPdfs)
              End Sub)
     End Sub
 

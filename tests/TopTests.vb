@@ -1,6 +1,6 @@
 Imports SelmeRix
 
-''' <summary>Jobs 2 (information feed) and 3 (upload of unsent punches) on the top window.</summary>
+''' <summary>Jobs 2 (information feed), 3 (upload of unsent punches) and 12 (portal pages) on the top window.</summary>
 Public Class TopTests
 
     Private ReadOnly prv_strFeed As String = Path.Combine(Www, "service.example", "info", "info.xml")
@@ -75,6 +75,16 @@ Public Class TopTests
         Finally
             File.Delete(strUpload)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationOpensThePortalPage()
+        OnUi(Sub()
+                 Click(OpenTop(), "Button3")
+                 Dim axPortal As AxSHDocVw.AxWebBrowser = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) f.Controls.OfType(Of AxSHDocVw.AxWebBrowser)()).Single()
+                 Assert.True(axPortal.Visible)
+                 Assert.Equal("http://attendance-portal.example/regist.aspx", axPortal.LocationURL)
+             End Sub)
     End Sub
 
 End Class
