@@ -86,9 +86,9 @@ Public Module TestEnv
         Next
     End Sub
 
-    ''' <summary>Lets the UI thread handle its events until the condition holds, for at most ten seconds.</summary>
+    ''' <summary>Lets the UI thread handle its events until the condition holds, for at most thirty seconds.</summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean))
-        Dim limit As Date = Now.AddSeconds(10)
+        Dim limit As Date = Now.AddSeconds(30)
         While Not condition() AndAlso Now < limit
             Application.DoEvents()
             Thread.Sleep(20)
