@@ -6,13 +6,9 @@ Public Class AdminTests
     Private ReadOnly prv_strIni As String = Path.Combine(AppPath, "setup.ini")
 
     ' The top window with a fresh setup.ini (shop id 0).
-    Private Function OpenTop() As top
+    Private Function OpenFreshTop() As top
         File.Delete(prv_strIni)
-        LoadIniFile()
-        LoadInfoIniFile()
-        Dim frmTop As New top
-        frmTop.Show()
-        Return frmTop
+        Return OpenTop()
     End Function
 
     ' Login values as mstQR sends them.
@@ -23,11 +19,10 @@ Public Class AdminTests
     <Fact>
     Public Sub AdminLoginOpensMasterAndSavesShopId()
         OnUi(Sub()
-                 Dim frmTop As top = OpenTop()
+                 Dim frmTop As top = OpenFreshTop()
                  Dim blnKept As Boolean, strPage As String = Nothing, strIniAtLogin As String = Nothing
-                 Dim strPdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-                 Directory.CreateDirectory(strPdf)
-                 Dim intPdfs As Integer = Directory.GetFiles(strPdf).Length
+                 Directory.CreateDirectory(PdfFolder)
+                 Dim intPdfs As Integer = Directory.GetFiles(PdfFolder).Length
                  Dialogs("DialogForm") = Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
                  ' Run from the dialog's own message loop, so the dialogs they open are answered.
                  Dialogs("mstQR") = Sub(f) f.BeginInvoke(New MethodInvoker(
@@ -59,15 +54,15 @@ Public Class AdminTests
                  Assert.Contains("設定が完了しました", Messages)
                  Assert.Contains("MotoMise=5", File.ReadAllText(prv_strIni))
                  ' 画面印刷 on the admin page printed it.
-                 WaitFor(Function() Directory.GetFiles(strPdf).Length > intPdfs)
-                 Assert.True(Directory.GetFiles(strPdf).Length > intPdfs)
+                 WaitFor(Function() Directory.GetFiles(PdfFolder).Length > intPdfs)
+                 Assert.True(Directory.GetFiles(PdfFolder).Length > intPdfs)
              End Sub)
     End Sub
 
     <Fact>
     Public Sub WebTimeCardAsksLoginOnlyOnce()
         OnUi(Sub()
-                 Dim frmTop As top = OpenTop()
+                 Dim frmTop As top = OpenFreshTop()
                  mstLoginID = ""
                  Dialogs("mstQR") = Sub(f)
                                         CType(f, mstQR).TextBox1.Text = "admin"
@@ -89,7 +84,7 @@ Public Class AdminTests
     <Fact>
     Public Sub SetupShowsSavesAndRefusesLetters()
         OnUi(Sub()
-                 Dim frmTop As top = OpenTop()
+                 Dim frmTop As top = OpenFreshTop()
                  Dim strShown As String = Nothing, strIniAfterLetter As String = Nothing
                  Dialogs("frmSetup") = Sub(f) f.BeginInvoke(New MethodInvoker(
                      Sub()

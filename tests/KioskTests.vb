@@ -18,10 +18,7 @@ Public Class KioskTests
                                                  strCard = CType(f, frmPerTimeCard).AxWebBrowser1.LocationURL
                                                  f.Close()
                                              End Sub
-                 LoadIniFile()
-                 LoadInfoIniFile()
-                 Dim frmTop As New top
-                 frmTop.Show()
+                 OpenTop()
                  Dim frm As New frmMain
                  frm.Show()
                  Assert.Equal(HPTaiki, frm.AxWebBrowser1.LocationURL)

@@ -8,7 +8,6 @@ Public Class PrintTests
 
     Private Const KEY As String = "DECRYPTION_KEY_PLACEHOLDER"
     Private ReadOnly prv_strQrImg As String = Path.Combine(AppPath, "qrimg")
-    Private ReadOnly prv_strPdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
     ' Logs in as the admin, goes to the QR data page and clicks ダウンロード (from strFile instead, when given).
     Private Function Download(Optional ByVal strFile As String = Nothing) As frmMaster
@@ -70,7 +69,7 @@ Public Class PrintTests
         Dim strPdf As String = Nothing
         Dim strPng As String = Path.Combine(Path.GetTempPath(), "printtests")
         WaitFor(Function()
-                    strPdf = Directory.GetFiles(prv_strPdf).Except(strOld).FirstOrDefault()
+                    strPdf = Directory.GetFiles(PdfFolder).Except(strOld).FirstOrDefault()
                     Return strPdf IsNot Nothing AndAlso Run("pdftoppm", "-r 50 -png -singlefile """ & strPdf & """ " & strPng) IsNot Nothing
                 End Function)
         Using bmp As New Bitmap(strPng & ".png")
@@ -89,8 +88,8 @@ Public Class PrintTests
 
     <Fact>
     Public Sub DownloadPrintsEveryCardFromTheChosenSlot()
-        Directory.CreateDirectory(prv_strPdf)
-        Dim strOld() As String = Directory.GetFiles(prv_strPdf)
+        Directory.CreateDirectory(PdfFolder)
+        Dim strOld() As String = Directory.GetFiles(PdfFolder)
         OnUi(Sub()
                  Answers("Button1", "Button4")
                  Dim frm As frmMaster = Download()
@@ -102,8 +101,8 @@ Public Class PrintTests
 
     <Fact>
     Public Sub DownloadPrintsOnlyTheCheckedCards()
-        Directory.CreateDirectory(prv_strPdf)
-        Dim strOld() As String = Directory.GetFiles(prv_strPdf)
+        Directory.CreateDirectory(PdfFolder)
+        Dim strOld() As String = Directory.GetFiles(PdfFolder)
         OnUi(Sub()
                  Answers("Button2", "Button1", 0, 2)
                  Download()

@@ -11,6 +11,8 @@ Public Module TestEnv
 
     Public ReadOnly AppPath As String = Path.GetDirectoryName(GetType(SelmeRix.top).Assembly.Location)
     Public ReadOnly Www As String = Path.Combine(AppPath, "www")
+    ''' <summary>Where the CUPS PDF printer writes what is printed.</summary>
+    Public ReadOnly PdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
     ''' <summary>Texts of the message boxes shown, and type names of the forms opened, in order.</summary>
     Public Messages As New List(Of String)
@@ -94,6 +96,15 @@ Public Module TestEnv
             Thread.Sleep(20)
         End While
     End Sub
+
+    ''' <summary>Opens the top window as the start does, after setup.ini and UpInfo.ini are read.</summary>
+    Public Function OpenTop() As SelmeRix.top
+        SelmeRix.mdlStd.LoadIniFile()
+        SelmeRix.mdlStd.LoadInfoIniFile()
+        Dim frmTop As New SelmeRix.top
+        frmTop.Show()
+        Return frmTop
+    End Function
 
     ''' <summary>Clicks the named button of a form.</summary>
     Public Sub Click(ByVal f As Form, ByVal name As String)

@@ -5,14 +5,6 @@ Public Class TopTests
 
     Private ReadOnly prv_strFeed As String = Path.Combine(Www, "service.example", "info", "info.xml")
 
-    Private Function OpenTop() As top
-        LoadIniFile()
-        LoadInfoIniFile()
-        Dim frmTop As New top
-        frmTop.Show()
-        Return frmTop
-    End Function
-
     ' The balloon the top window opened, or Nothing.
     Private Function Balloon() As frmInfo
         Return Application.OpenForms.OfType(Of frmInfo)().LastOrDefault()

@@ -138,31 +138,39 @@ Public Module Server
         Return r
     End Function
 
-    Sub TimeForLocal(s As NetworkStream, query As String)
+    ' The row of the data file whose first two columns are the decrypted id and pass of the query, or Nothing.
+    Function LoginRow(file As String, query As String) As String()
         Dim id As String = Decrypt(Arg(query, "id"))
         Dim pass As String = Decrypt(Arg(query, "pass"))
-        For Each r As String() In Rows("staff.txt")
-            If r(0) = id And r(1) = pass Then
-                Answer(s, "200 OK", "text/html; charset=utf-8", "<html><head><meta charset=""utf-8""></head><body>" & r(2) & "さん<br>" & _
-                       "<input type=submit value=出勤 name=" & r(0) & "><br><a href=""sumi.htm"">打刻する</a></body></html>")
-                Exit Sub
-            End If
+        For Each r As String() In Rows(file)
+            If r(0) = id And r(1) = pass Then Return r
         Next
-        Send(s, "HTTP/1.1 302 Found" & vbCrLf & "Location: http://service.example/dame.htm" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+        Return Nothing
+    End Function
+
+    Sub Redirect(s As NetworkStream, location As String)
+        Send(s, "HTTP/1.1 302 Found" & vbCrLf & "Location: " & location & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+    End Sub
+
+    Sub TimeForLocal(s As NetworkStream, query As String)
+        Dim r As String() = LoginRow("staff.txt", query)
+        If r Is Nothing Then
+            Redirect(s, "http://service.example/dame.htm")
+        Else
+            Answer(s, "200 OK", "text/html; charset=utf-8", "<html><head><meta charset=""utf-8""></head><body>" & r(2) & "さん<br>" & _
+                   "<input type=submit value=出勤 name=" & r(0) & "><br><a href=""sumi.htm"">打刻する</a></body></html>")
+        End If
     End Sub
 
     Sub Master(s As NetworkStream, query As String)
-        Dim id As String = Decrypt(Arg(query, "id"))
-        Dim pass As String = Decrypt(Arg(query, "pass"))
-        For Each r As String() In Rows("admin.txt")
-            If r(0) = id And r(1) = pass Then
-                Answer(s, "200 OK", "text/html; charset=utf-8", "<html><head><meta charset=""utf-8""></head><body>管理者画面<br>" & _
-                       "<input type=button value=従業員QRコード作成 name=" & r(2) & "><br><a href=""msel.htm?" & r(2) & """>店舗ID登録</a><br>" & _
-                       "<a href=""HakkouOK.aspx?fnm=" & r(2) & """>従業員QRコード作成</a></body></html>")
-                Exit Sub
-            End If
-        Next
-        Send(s, "HTTP/1.1 302 Found" & vbCrLf & "Location: http://service.example/frmlogin.htm" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+        Dim r As String() = LoginRow("admin.txt", query)
+        If r Is Nothing Then
+            Redirect(s, "http://service.example/frmlogin.htm")
+        Else
+            Answer(s, "200 OK", "text/html; charset=utf-8", "<html><head><meta charset=""utf-8""></head><body>管理者画面<br>" & _
+                   "<input type=button value=従業員QRコード作成 name=" & r(2) & "><br><a href=""msel.htm?" & r(2) & """>店舗ID登録</a><br>" & _
+                   "<a href=""HakkouOK.aspx?fnm=" & r(2) & """>従業員QRコード作成</a></body></html>")
+        End If
     End Sub
 
     ' Member data as clsRdf.mkDataforQR reads it, with values encrypted as frmMaster decrypts them.
