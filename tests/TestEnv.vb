@@ -24,13 +24,12 @@ Public Module TestEnv
     Private prv_seen As New HashSet(Of Form)
     Private prv_started As Boolean
 
-    ''' <summary>Runs the body on the UI thread with a fresh database and answerer, and waits for it.</summary>
+    ''' <summary>Runs the body on the UI thread with a fresh database and answerer, and waits for it, failing when it doesn't come back.</summary>
     Public Sub OnUi(ByVal body As Action)
         If Not prv_started Then
             prv_started = True
             StubServer.Server.Start(Www, 18080, 12525, 12110)
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:18080")
-            Net.ServicePointManager.DefaultConnectionLimit = 100
             Environment.SetEnvironmentVariable("SATMAIL_SMTP", "127.0.0.1:12525")
             Environment.SetEnvironmentVariable("SATMAIL_POP", "127.0.0.1:12110")
             Dim ui As New Thread(AddressOf UiLoop)
@@ -58,7 +57,7 @@ Public Module TestEnv
                           Next
                           done.Set()
                       End Sub)
-        done.Wait()
+        If Not done.Wait(TimeSpan.FromMinutes(1)) Then Throw New TimeoutException("The UI thread did not come back within a minute.")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 

@@ -213,6 +213,7 @@ Public Class clsRdf
                     End If
                 End If
             End While
+            fileReader.Close()
         Catch ex As Exception
             Return -1
         End Try
@@ -288,6 +289,7 @@ Public Class clsRdf
                     End If
                 End If
             End While
+            UMbnGet.Close()
 
         Catch ex As Exception
             QRSuu = -1
