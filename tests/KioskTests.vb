@@ -34,6 +34,12 @@ Public Class KioskTests
                  frm.TextBox1.Text = "101#pw999"
                  Assert.Equal("http://service.example/dame.htm", frm.AxWebBrowser1.LocationURL)
                  Assert.False(frm.Button1.Visible)
+
+                 ' After a bad scan the idle reload runs again and the next scan is read alone.
+                 frm.TextBox1.Text = "101pw101"
+                 Assert.True(frm.Timer1.Enabled)
+                 frm.TextBox1.AppendText("101#pw101")
+                 Assert.True(frm.Button1.Visible)
              End Sub)
     End Sub
 
@@ -64,6 +70,11 @@ Public Class KioskTests
                  Assert.Equal(intLines + 1, LogLines().Length)
                  Assert.Equal("1", Sqlite("SELECT COUNT(*) FROM 打刻;"))
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EncodeByDESIsUndoneByDecodeByDES()
+        Assert.Equal("山田太郎#pw101", clsEncode.DecodeByDES(clsEncode.EncodeByDES("山田太郎#pw101")))
     End Sub
 
     <Fact>

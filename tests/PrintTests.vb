@@ -125,6 +125,11 @@ Public Class PrintTests
                  Dim strSent As String = File.ReadAllText(Directory.GetFiles(strMail).Except(strOld).Single())
                  Assert.Contains("To: yamada@shop.test", strSent)
                  Assert.Contains("attachment; filename=qr101.jpg", strSent)
+
+                 ' A row whose send fails stays unsent.
+                 Sqlite("INSERT INTO メール送信 (メルアド,メール内容ID,添付) VALUES ('yamada',1,'');")
+                 Assert.Equal(-1S, CShort(satMailSend(0, "", "", "", "")))
+                 Assert.Equal("1" & vbLf & "0", Sqlite("SELECT フラグ FROM メール送信 ORDER BY ID;"))
              End Sub)
     End Sub
 

@@ -13,9 +13,9 @@ Module mdlSatMail
     ByVal subject As String, ByVal tenpu_fn As String) As Integer
 
     Declare Function RecvPopCount Lib "satmail.dll" () As Integer
-    Declare Function RecvPopSubject Lib "satmail.dll" (ByVal no As Integer) As StringBuilder
-    Declare Function RecvPopMailFile Lib "satmail.dll" (ByVal no As Integer) As StringBuilder
+    Declare Function RecvPopSubject Lib "satmail.dll" (ByVal no As Integer) As IntPtr
+    Declare Function RecvPopMailFile Lib "satmail.dll" (ByVal no As Integer) As IntPtr
     Declare Function DelPopMail Lib "satmail.dll" (ByVal no As Integer) As Integer
 
-    Declare Function RecvPopMail Lib "satmail.dll" (ByVal no As Integer) As StringBuilder
+    Declare Function RecvPopMail Lib "satmail.dll" (ByVal no As Integer) As IntPtr
 End Module

@@ -22,10 +22,13 @@ Public Class Uploader
       myWebClient = New System.Net.WebClient()
       ' UploadFile sends the file by HTTP POST and waits for the reply. Network and server errors
       ' reach the caller as exceptions.
-      resword = myWebClient.UploadFile(UkeURL, motoFile)
+      Try
+         resword = myWebClient.UploadFile(UkeURL, motoFile)
+      Finally
+         myWebClient.Dispose()
+      End Try
       ' The reply bytes are read as ASCII, so any non-ASCII byte comes out as '?'.
       response = System.Text.Encoding.ASCII.GetString(resword)
-      myWebClient.Dispose()
       Console.WriteLine(response)
 
    End Sub

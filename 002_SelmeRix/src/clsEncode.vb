@@ -4,6 +4,9 @@ Imports System.Security.Cryptography
 
 Public Class clsEncode
 
+    ' EncodeByDES and DecodeByDES share this key and IV, so a decode undoes an encode of the same run.
+    Private Shared prv_objDes As New TripleDESCryptoServiceProvider
+
     Public Shared Function Encode4Ftp(ByVal val_strObj As String) As String
 
         Dim i_byteAscArray() As Byte
@@ -70,7 +73,7 @@ Public Class clsEncode
 
     Public Shared Function EncodeByDES(ByVal val_strObj As String) As String
 
-        Dim i_objDesobj As New TripleDESCryptoServiceProvider
+        Dim i_objDesobj As TripleDESCryptoServiceProvider = prv_objDes
         Dim i_byteStrPass(), i_byteVector(), i_byteStrEncrypt() As Byte
         Dim i_objCrpStream As CryptoStream
         Dim i_objDesEncrypt As TripleDESCryptoServiceProvider
@@ -87,12 +90,12 @@ Public Class clsEncode
         i_objCrpStream.Close()
         i_byteStrEncrypt = i_objMemStrEncrypt.ToArray()
         i_objMemStrEncrypt.Close()
-        Return System.Text.Encoding.Unicode.GetString(i_byteStrEncrypt)
+        Return Convert.ToBase64String(i_byteStrEncrypt)
 
     End Function
     Public Shared Function DecodeByDES(ByVal val_strObj As String) As String
 
-        Dim i_objDesobj As New TripleDESCryptoServiceProvider
+        Dim i_objDesobj As TripleDESCryptoServiceProvider = prv_objDes
         Dim i_byteStrPass(), i_byteVector(), i_byteStrEncrypt() As Byte
         Dim i_objCrpStream As CryptoStream
         Dim i_objDesEncrypt As TripleDESCryptoServiceProvider
@@ -101,7 +104,7 @@ Public Class clsEncode
 
         i_byteStrPass = i_objDesobj.Key
         i_byteVector = i_objDesobj.IV
-        i_byteStrSource = System.Text.Encoding.Unicode.GetBytes(val_strObj)
+        i_byteStrSource = Convert.FromBase64String(val_strObj)
         i_objDesEncrypt = New TripleDESCryptoServiceProvider
         i_objMemStrEncrypt = New System.IO.MemoryStream
         i_objCrpStream = New CryptoStream(i_objMemStrEncrypt, i_objDesEncrypt.CreateDecryptor(i_byteStrPass, i_byteVector), CryptoStreamMode.Write)

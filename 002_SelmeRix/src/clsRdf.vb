@@ -84,9 +84,10 @@ Public Class clsRdf
     ''' </summary>
     Public Function GetInformation() As Short
         GetInformation = 1
+        Dim fileReader As XmlTextReader = Nothing
 
         Try
-            Dim fileReader As XmlTextReader = New XmlTextReader(pbl_strXmlResource)
+            fileReader = New XmlTextReader(pbl_strXmlResource)
             ' Keeps the reader from fetching external DTDs or entities named in the feed.
             fileReader.XmlResolver = Nothing
 
@@ -215,6 +216,7 @@ Public Class clsRdf
             End While
             fileReader.Close()
         Catch ex As Exception
+            If Not fileReader Is Nothing Then fileReader.Close()
             Return -1
         End Try
 
@@ -292,6 +294,7 @@ Public Class clsRdf
             UMbnGet.Close()
 
         Catch ex As Exception
+            If Not UMbnGet Is Nothing Then UMbnGet.Close()
             QRSuu = -1
         End Try
         Return QRSuu

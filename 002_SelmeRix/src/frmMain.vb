@@ -136,6 +136,7 @@ Public Class frmMain
                 Daksel = 99
                 DakSele = New frmDakSelect
                 DakSele.ShowDialog()
+                DakSele.Dispose()
                 If Daksel <> 99 Then
                     Dim objConnection As New ADODB.Connection
                     Dim objCommand As New ADODB.Command
@@ -167,8 +168,11 @@ Public Class frmMain
                     objCommand.Parameters.Append(objCommand.CreateParameter("打刻時", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput, 0, Now))
 
                     'コマンドの実行
-                    objCommand.Execute()
-                    objConnection.Close()
+                    Try
+                        objCommand.Execute()
+                    Finally
+                        objConnection.Close()
+                    End Try
                 End If
 
 
@@ -181,6 +185,9 @@ Public Class frmMain
                             pbl_clsErr.MessageError, _
                             MessageBoxButtons.OK, _
                             MessageBoxIcon.Exclamation)
+            ' The next scan starts from an empty box, and online the idle reload runs again.
+            TextBox1.Text = ""
+            Timer1.Enabled = Not flgAcc
         End Try
 
     End Sub
@@ -233,11 +240,12 @@ Public Class frmMain
         If KeyFound > 0 Then
             Dim arrHtml() As String
             ' For example, the markup "value=出勤 name=123>" gives 123. Val returns 0 for
-            ' non-numeric text. If the markup is absent, arrHtml(1) does not exist and this
-            ' throws.
+            ' non-numeric text. If the markup is absent, the button stays hidden.
             arrHtml = Split(sender.document.body.innerHTML, "value=出勤 name=")
-            TcStfID = Val(Mid(arrHtml(1), 1, arrHtml(1).IndexOf(">"c)))
-            If TcStfID > 0 Then Button1.Visible = True
+            If UBound(arrHtml) > 0 Then
+                TcStfID = Val(Mid(arrHtml(1), 1, arrHtml(1).IndexOf(">"c)))
+                If TcStfID > 0 Then Button1.Visible = True
+            End If
         End If
 
 
@@ -308,5 +316,6 @@ Public Class frmMain
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim PTC As New frmPerTimeCard
         PTC.ShowDialog()
+        PTC.Dispose()
     End Sub
 End Class

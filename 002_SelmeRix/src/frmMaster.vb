@@ -63,9 +63,9 @@ Partial Public Class frmMaster
         If iPos > 0 Then
             Button3.Visible = True
             Dim wstr() As String = Split(surl, "?")
-            ' The shop number is whatever follows the last "?" in the URL. Convert.ToInt32 throws
-            ' if it is not numeric.
-            MotoMise = Convert.ToInt32(wstr(UBound(wstr)))
+            ' The shop number is whatever follows the last "?" in the URL. It is kept as it was
+            ' when that text is not a number.
+            If IsNumeric(wstr(UBound(wstr))) Then MotoMise = Convert.ToInt32(wstr(UBound(wstr)))
         End If
 
         iPos = surl.IndexOf("HakkouOK", 1)
@@ -82,11 +82,13 @@ Partial Public Class frmMaster
             Button4.Visible = False
             If MotoMise = 0 Or MotoMise = 1 Then
                 ' The shop ID is taken from the page HTML: the text after the button marker, up to
-                ' the next ">". The marker must be present for wstr(1) to exist. Val gives 0 for
+                ' the next ">". Without the marker nothing is taken or saved. Val gives 0 for
                 ' non-numeric text.
                 Dim wstr() As String = Split(sender.document.body.innerHTML, "value=従業員QRコード作成 name=")
-                MotoMise = Val(Mid(wstr(1), 1, wstr(1).IndexOf(">")))
-                SaveIniFile()
+                If UBound(wstr) > 0 Then
+                    MotoMise = Val(Mid(wstr(1), 1, wstr(1).IndexOf(">")))
+                    SaveIniFile()
+                End If
             End If
         End If
     End Sub
@@ -95,7 +97,7 @@ Partial Public Class frmMaster
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         If SaveIniFile() < 0 Then
             MessageBox.Show(pbl_clsErr.MessageInitFileIncorrect, pbl_clsErr.MessageError, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Throw New Exception
+            Exit Sub
         End If
         MsgBox("設定が完了しました")
         AxWebBrowser1.Navigate(strPageAddr)
@@ -310,8 +312,9 @@ ks:         img = New Bitmap(QRMakeUp(clsEncode.DecryptString(QRID(i), "DECRYPTI
             img.Dispose()
             iCount = iCount + 1
             ' Ten slots (five rows by two columns) fill a page. PriSttNo records where the next
-            ' PrintPage call resumes, and iCount restarts at the top-left slot.
-            If iCount = 10 Then
+            ' PrintPage call resumes, and iCount restarts at the top-left slot. After the last
+            ' card no page follows.
+            If iCount = 10 And i < QRSuu - 1 Then
                 e.HasMorePages = True
                 iCount = 0
                 PriSttNo = i + 1

@@ -87,7 +87,7 @@ Module mdlMain
 
     ''' <summary>
     ''' MailHouhou 0 sends every queued row with フラグ = 0, and 1 sends one message from the
-    ''' arguments. Returns 1, or -1 when the single send returns 0.
+    ''' arguments. Returns 1, or -1 when a send returns 0.
     ''' </summary>
     Public Function satMailSend(ByVal MailHouhou As Short, ByVal Haisaki As String, ByVal MailSub As String, ByVal MailBun As String, ByVal Tenpu_fn As String)
 
@@ -144,7 +144,11 @@ Module mdlMain
                     Do Until mrws.EOF
 
 
-                        SendSmtpMail(pbl_fromAddr, mrws.Fields.Item("メルアド").Value, mrws.Fields.Item("subject").Value, mrws.Fields.Item("body").Value, mrws.Fields.Item("添付").Value)
+                        If SendSmtpMail(pbl_fromAddr, mrws.Fields.Item("メルアド").Value, mrws.Fields.Item("subject").Value, mrws.Fields.Item("body").Value, mrws.Fields.Item("添付").Value) = 0 Then
+                            ' A row whose send failed stays at 0, to be sent again.
+                            kekka = -1
+                            GoTo NextRow
+                        End If
 
                         ' Each row is set to 1 right after its send, so it is not selected again.
                         MysqlC = "UPDATE メール送信 SET フラグ = 1 WHERE ID = ?;"
@@ -160,6 +164,7 @@ Module mdlMain
                         KRcmd.Parameters.Append(KRcmd.CreateParameter("ID", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 0, mrws.Fields.Item("ID").Value))
                         KRcmd.Execute()
 
+NextRow:
                         mrws.MoveNext()
 
                     Loop

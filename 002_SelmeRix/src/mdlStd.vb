@@ -93,7 +93,7 @@ Module mdlStd
          ' After the message the function returns Nothing, and every path built from
          ' pbl_strAppPath then starts with a bare backslash.
          MessageBox.Show(ex.Message, _
-                         pbl_clsErr.MessageError, _
+                         New clsError().MessageError, _
                          MessageBoxButtons.OK, _
                          MessageBoxIcon.Exclamation)
 
@@ -272,7 +272,7 @@ Module mdlStd
    Public pbl_fromAddr As String = "info@vendor.example"
    Public pbl_fromName As String = "info@vendor.example"
    Public pbl_MAcount As String = "mailuser"
-   Public pbl_MPass As String = "YOUR_MAIL_PASSWORD"
+   Public pbl_MPass As String = GetSetting(pbl_strAppNameDefault, "Settings", "MailPassword", "YOUR_MAIL_PASSWORD")
    Public pbl_ModemT As Int32 = 0
 
 #End Region
@@ -283,8 +283,8 @@ Module mdlStd
    Public LoginPat As Short
    Public Daksel As Short
 
-   Public Const pbl_strSubPointPasswordMaster As String = "YOUR_MASTER_PASSWORD"
-   Public Const pbl_strSetupPasswordMaster As String = "YOUR_MASTER_PASSWORD"
+   Public pbl_strSubPointPasswordMaster As String = GetSetting(pbl_strAppNameDefault, "Settings", "SubPointPasswordMaster", "YOUR_MASTER_PASSWORD")
+   Public pbl_strSetupPasswordMaster As String = GetSetting(pbl_strAppNameDefault, "Settings", "SetupPasswordMaster", "YOUR_MASTER_PASSWORD")
 
 #End Region
 
@@ -338,7 +338,7 @@ Module mdlStd
    '********************************************************************************
    '~~~<Def>
    '~~~<Security> 
-   Public pbl_strMdbPassword As String = "YOUR_DB_PASSWORD"
+   Public pbl_strMdbPassword As String = GetSetting(pbl_strAppNameDefault, "Settings", "MdbPassword", "YOUR_DB_PASSWORD")
 
    '********************************************************************************
    '* Name  : pbl_strConnectionString
@@ -669,10 +669,11 @@ Module mdlStd
          ' and an unreadable value give the same card position.
          pbl_CardX = 65
          pbl_CardY = 35
-         SaveIniFile()
+         shtFuncRes = SaveIniFile()
 
       Catch ex As Exception
          '~~~<Error Trap>
+         shtFuncRes = -1
          MessageBox.Show(pbl_clsErr.MessageCannotRegistData, _
                          pbl_clsErr.MessageError, _
                          MessageBoxButtons.OK, _
@@ -699,6 +700,7 @@ Module mdlStd
 
       Catch ex As Exception
          '~~~<Error Trap>
+         lngFuncRes = -1
          MessageBox.Show(pbl_clsErr.MessageCannotDeleteData, _
                          pbl_clsErr.MessageError, _
                          MessageBoxButtons.OK, _

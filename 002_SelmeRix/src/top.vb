@@ -51,6 +51,7 @@ Public Class top
 
     Private Sub picUpdate_MouseUp1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUpdate.MouseUp
         If ScanOpen = True Then
+            If blnIsUpdateRequired Then picUpdate.Location = New Point(picUpdate.Location.X - 4, picUpdate.Location.Y - 4)
             MsgBox("イベントを起動中は操作できません。")
             Exit Sub
         End If
@@ -126,6 +127,7 @@ Public Class top
                 cmk.Open(pbl_strConnectionString)
             Catch ex As Exception
                 MessageBox.Show(pbl_clsErr.MessageCannotConnectServer, pbl_clsErr.MessageError, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                pbl_frmSplash.Hide()
                 Return
             End Try
 
@@ -164,8 +166,8 @@ Public Class top
                     Uploader.fileUploader("http://attendance-upload.example/webfileRecieve/selmerix/uke.aspx", pbl_strAppPath & "\" + MotoMise.ToString + ".ini")
 
                     'ローカルのテキストファイルは削除
-                    If System.IO.File.Exists(pbl_strAppPath & "\dat.ini") Then
-                        System.IO.File.Delete(pbl_strAppPath & "\dat.ini")
+                    If System.IO.File.Exists(pbl_strAppPath & "\" + MotoMise.ToString + ".ini") Then
+                        System.IO.File.Delete(pbl_strAppPath & "\" + MotoMise.ToString + ".ini")
                     End If
 
                     cmk.CommitTrans()
