@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Xml
-Imports QR_Encode
+Imports QR_Encode_Class
 
 
 ''' <summary>

@@ -1,4 +1,4 @@
-Imports Microsoft.mshtml
+Imports mshtml
 Imports ADODB
 
 
