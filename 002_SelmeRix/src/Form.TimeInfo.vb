@@ -53,11 +53,11 @@ Public Class frmInfo
 	''' Set the properties before showing the form, because they are copied into the labels and the
 	''' position only here.
 	''' </summary>
-	Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Dim Crl As Control
 		' Every child control forwards its Click, so a click anywhere on the popup closes it.
 		For Each Crl In Me.Controls
-			AddHandler Crl.Click, AddressOf Form1_Click
+			AddHandler Crl.Click, AddressOf frmInfo_Click
 		Next
 		Me.lblTitle.Text = m_sTitle
 		Me.lblDescription.Text = m_sDescription
@@ -100,13 +100,13 @@ Public Class frmInfo
 	''' <summary>
 	''' This removes the handlers that Load added, one for each child.
 	''' </summary>
-	Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+	Private Sub frmInfo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 		Dim Crl As Control
 		For Each Crl In Me.Controls
-			RemoveHandler Crl.Click, AddressOf Form1_Click
+			RemoveHandler Crl.Click, AddressOf frmInfo_Click
 		Next
 	End Sub
-	Private Sub Form1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
+	Private Sub frmInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
 		Me.Close()
 	End Sub
 

@@ -39,7 +39,7 @@ Partial Public Class frmMaster
         AxWebBrowser1.Navigate(strPageAddr)
     End Sub
 
-    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmMaster_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -280,9 +280,9 @@ Partial Public Class frmMaster
         For i = PriSttNo To QRSuu - 1
             ' When PAorO is False every employee is printed. When it is True, entries whose QRSuru
             ' flag is False jump to the Next without using a slot.
-            If PAorO = False Then GoTo ks
-            If QRSuru(i) = False Then GoTo yl
-ks:         img = New Bitmap(QRMakeUp(clsEncode.DecryptString(QRID(i), "DECRYPTION_KEY_PLACEHOLDER"), _
+            If PAorO = False Then GoTo PrintCard
+            If QRSuru(i) = False Then GoTo NextCard
+PrintCard:  img = New Bitmap(QRMakeUp(clsEncode.DecryptString(QRID(i), "DECRYPTION_KEY_PLACEHOLDER"), _
                                         clsEncode.DecryptString(QRPass(i), "DECRYPTION_KEY_PLACEHOLDER"), 1))
             ' Cards sit on an A4 grid in millimetres (210 x 297) scaled to the page bounds. An
             ' even slot goes in the left column at 14 mm and an odd slot in the right column at
@@ -320,7 +320,7 @@ ks:         img = New Bitmap(QRMakeUp(clsEncode.DecryptString(QRID(i), "DECRYPTI
                 PriSttNo = i + 1
                 Exit Sub
             End If
-yl:     Next
+NextCard: Next
         e.HasMorePages = False
     End Sub
 

@@ -91,14 +91,14 @@ Module mdlMain
     ''' </summary>
     Public Function satMailSend(ByVal MailHouhou As Short, ByVal Haisaki As String, ByVal MailSub As String, ByVal MailBun As String, ByVal Tenpu_fn As String)
 
-        Dim pbl_longLastCommand As Long
+        Dim lngLastCommand As Long
         Dim SendedComFlg As Boolean
         Dim kekka As Short
         kekka = 1
 
         SendedComFlg = False
 
-        pbl_longLastCommand = ConnectPopServer(pbl_ModemT, _
+        lngLastCommand = ConnectPopServer(pbl_ModemT, _
                                                         pbl_POPName, _
                                                         pbl_MAcount, _
                                                         pbl_MPass)
@@ -106,7 +106,7 @@ Module mdlMain
         ' goes ahead.
         DisConnectPopServer()
 
-        If pbl_longLastCommand <> 0 Then
+        If lngLastCommand <> 0 Then
             If ConnectSmtpServer(pbl_ModemT, pbl_SMTPName) = 0 Then
                 ' When the SMTP connect returns 0, sending is skipped but the code still reaches
                 ' the disconnect at DCmr1.
@@ -122,8 +122,8 @@ Module mdlMain
                     Dim MRcn As Connection = New Connection()
                     ' Rows are marked through RcAlt while MRcn holds the open recordset.
                     Dim RcAlt As Connection = New Connection()
-                    Dim MysqlC As String
-                    MysqlC = "SELECT * FROM Q_メール送信一覧 WHERE フラグ = 0"
+                    Dim strSQL As String
+                    strSQL = "SELECT * FROM Q_メール送信一覧 WHERE フラグ = 0"
 
 
                     Try
@@ -138,7 +138,7 @@ Module mdlMain
 
                     ' レコードセットを開く
                     mrws.Open(
-                        MysqlC, MRcn,
+                        strSQL, MRcn,
                         CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
                     Do Until mrws.EOF
@@ -151,11 +151,11 @@ Module mdlMain
                         End If
 
                         ' Each row is set to 1 right after its send, so it is not selected again.
-                        MysqlC = "UPDATE メール送信 SET フラグ = 1 WHERE ID = ?;"
+                        strSQL = "UPDATE メール送信 SET フラグ = 1 WHERE ID = ?;"
 
 
                         KRcmd.ActiveConnection = RcAlt
-                        KRcmd.CommandText = MysqlC
+                        KRcmd.CommandText = strSQL
                         ' The command object is reused, so the previous row's ID parameter is
                         ' removed to leave one parameter for the single "?".
                         If KRcmd.Parameters.Count > 0 Then

@@ -31,25 +31,25 @@ Public Class top
 
 #Region "sub & functions"
 
-    Private Sub picUpdate_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUpdate.MouseDown
+    Private Sub picUpdate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUpdate.MouseDown
         If blnIsUpdateRequired Then
             picUpdate.Location = New Point(picUpdate.Location.X + 4, picUpdate.Location.Y + 4)
         End If
     End Sub
 
-    Private Sub picUpdate_MouseEnter1(ByVal sender As Object, ByVal e As System.EventArgs) Handles picUpdate.MouseEnter
+    Private Sub picUpdate_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picUpdate.MouseEnter
         If blnIsUpdateRequired Then
             lblUpdate.ForeColor = Color.DarkViolet
         End If
     End Sub
 
-    Private Sub picUpdate_MouseLeave1(ByVal sender As Object, ByVal e As System.EventArgs) Handles picUpdate.MouseLeave
+    Private Sub picUpdate_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picUpdate.MouseLeave
         If blnIsUpdateRequired Then
             lblUpdate.ForeColor = Color.Silver
         End If
     End Sub
 
-    Private Sub picUpdate_MouseUp1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUpdate.MouseUp
+    Private Sub picUpdate_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUpdate.MouseUp
         If ScanOpen = True Then
             If blnIsUpdateRequired Then picUpdate.Location = New Point(picUpdate.Location.X - 4, picUpdate.Location.Y - 4)
             MsgBox("イベントを起動中は操作できません。")
@@ -139,15 +139,15 @@ Public Class top
                 pbl_frmSplash.lblInfo.Text = "未送信のデータをサーバーに転送します"
                 pbl_frmSplash.Refresh()
 
-                Dim str1 As String = ""
+                Dim strUpload As String = ""
                 '一応トランザクションを
                 cmk.BeginTrans()
                 Do Until rst.EOF
-                    str1 &= "bsdt<>" & rst.Fields("打刻従業員ID").Value
-                    str1 &= "<>" & rst.Fields("打刻従業員pass").Value
-                    str1 &= "<>" & rst.Fields("打刻種別").Value
-                    str1 &= "<>" & rst.Fields("打刻時").Value
-                    str1 &= "<>" & vbCrLf
+                    strUpload &= "bsdt<>" & rst.Fields("打刻従業員ID").Value
+                    strUpload &= "<>" & rst.Fields("打刻従業員pass").Value
+                    strUpload &= "<>" & rst.Fields("打刻種別").Value
+                    strUpload &= "<>" & rst.Fields("打刻時").Value
+                    strUpload &= "<>" & vbCrLf
                     strSQL = "UPDATE 打刻 SET アップデートフラグ = 1 WHERE 打刻ID = " & Convert.ToString(rst.Fields("打刻ID").Value) & ";"
 
                     '送信した旨の処理実行
@@ -160,7 +160,7 @@ Public Class top
 
                 Try
                     Dim sw As New System.IO.StreamWriter(pbl_strAppPath & "\" + MotoMise.ToString + ".ini")
-                    sw.Write(str1)
+                    sw.Write(strUpload)
                     sw.Close()
 
                     Uploader.fileUploader("http://attendance-upload.example/webfileRecieve/selmerix/uke.aspx", pbl_strAppPath & "\" + MotoMise.ToString + ".ini")
