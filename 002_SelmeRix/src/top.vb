@@ -83,10 +83,10 @@ Public Class top
         If prv_clsRdf.GetInformation() > 0 Then
             pbl_blnIsEnableTransfer = True
             If prv_clsRdf.pbl_strInformationSubject = "Information" And prv_clsRdf.pbl_dttInformationDate.AddDays(pbl_shtDaysOfShowInfo).CompareTo(Now) > 0 Then
-                ShowInfo(prv_clsRdf.pbl_strInformationSubject, prv_clsRdf.pbl_strInformationDescription, 0)
+                ShowInfo(prv_clsRdf.pbl_strInformationSubject, prv_clsRdf.pbl_strInformationDescription, SHOW_INFO_LEVEL_INFORMATION)
                 blnIsInformationExists = True
             ElseIf prv_clsRdf.pbl_strInformationSubject = "Update" And prv_clsRdf.pbl_dblNewestVersionNumber > pbl_dblVersion Then
-                ShowInfo(prv_clsRdf.pbl_strInformationSubject, prv_clsRdf.pbl_strInformationDescription, 1)
+                ShowInfo(prv_clsRdf.pbl_strInformationSubject, prv_clsRdf.pbl_strInformationDescription, SHOW_INFO_LEVEL_UPDATE)
                 blnIsUpdateRequired = True
 
                 picUpdateDisbled.Visible = False
@@ -98,7 +98,7 @@ Public Class top
 
                 blnIsInformationExists = True
             ElseIf prv_clsRdf.pbl_strInformationSubject = "Alert" Then
-                ShowInfo(prv_clsRdf.pbl_strInformationSubject, prv_clsRdf.pbl_strInformationDescription, 2)
+                ShowInfo(prv_clsRdf.pbl_strInformationSubject, prv_clsRdf.pbl_strInformationDescription, SHOW_INFO_LEVEL_ALERT)
                 blnIsInformationExists = True
             End If
 
@@ -194,11 +194,11 @@ Public Class top
         prv_frmInfo.sTitle = val_strShowTitle
         prv_frmInfo.sDescription = val_strShowText
         Select Case val_shtShowLevel
-            Case 0
+            Case SHOW_INFO_LEVEL_INFORMATION
                 prv_frmInfo.cDescriptionColor = Color.Black
-            Case 1
+            Case SHOW_INFO_LEVEL_UPDATE
                 prv_frmInfo.cDescriptionColor = Color.DarkViolet
-            Case 2
+            Case SHOW_INFO_LEVEL_ALERT
                 prv_frmInfo.cDescriptionColor = Color.Red
         End Select
         prv_frmInfo.Show()
