@@ -73,15 +73,14 @@ Public Class clsEncode
 
     Public Shared Function EncodeByDES(ByVal val_strObj As String) As String
 
-        Dim i_objDesobj As TripleDESCryptoServiceProvider = prv_objDes
         Dim i_byteStrPass(), i_byteVector(), i_byteStrEncrypt() As Byte
         Dim i_objCrpStream As CryptoStream
         Dim i_objDesEncrypt As TripleDESCryptoServiceProvider
         Dim i_objMemStrEncrypt As System.IO.MemoryStream
         Dim i_byteStrSource() As Byte
 
-        i_byteStrPass = i_objDesobj.Key
-        i_byteVector = i_objDesobj.IV
+        i_byteStrPass = prv_objDes.Key
+        i_byteVector = prv_objDes.IV
         i_byteStrSource = System.Text.Encoding.Unicode.GetBytes(val_strObj)
         i_objDesEncrypt = New TripleDESCryptoServiceProvider
         i_objMemStrEncrypt = New System.IO.MemoryStream
@@ -95,15 +94,14 @@ Public Class clsEncode
     End Function
     Public Shared Function DecodeByDES(ByVal val_strObj As String) As String
 
-        Dim i_objDesobj As TripleDESCryptoServiceProvider = prv_objDes
         Dim i_byteStrPass(), i_byteVector(), i_byteStrEncrypt() As Byte
         Dim i_objCrpStream As CryptoStream
         Dim i_objDesEncrypt As TripleDESCryptoServiceProvider
         Dim i_objMemStrEncrypt As System.IO.MemoryStream
         Dim i_byteStrSource() As Byte
 
-        i_byteStrPass = i_objDesobj.Key
-        i_byteVector = i_objDesobj.IV
+        i_byteStrPass = prv_objDes.Key
+        i_byteVector = prv_objDes.IV
         i_byteStrSource = Convert.FromBase64String(val_strObj)
         i_objDesEncrypt = New TripleDESCryptoServiceProvider
         i_objMemStrEncrypt = New System.IO.MemoryStream
@@ -230,9 +228,7 @@ Public Class clsEncode
             'サイズが小さい時は、お互いのbyteをxorで加算していく
             Dim newBytesCounter As Integer = 0
             For bytesCounter = newSize To bytes.Length - 1
-                newBytes(newBytesCounter) = CType( _
-                    newBytes(newBytesCounter) Xor bytes(bytesCounter), _
-                    Byte)
+                newBytes(newBytesCounter) = newBytes(newBytesCounter) Xor bytes(bytesCounter)
                 newBytesCounter += 1
                 If newBytesCounter >= newBytes.Length Then
                     newBytesCounter = 0

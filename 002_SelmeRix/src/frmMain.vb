@@ -197,13 +197,11 @@ Public Class frmMain
     End Sub
 
     Private Function Document_oncontextmenu() As Boolean
-        Dim sw As Boolean = False
-        Return sw
+        Return False
     End Function
 
     Private Function Document_onclick() As Boolean
-        Dim sw As Boolean = True
-        Return sw
+        Return True
     End Function
 
     Private Sub AxWebBrowser1_DocumentComplete(ByVal sender As Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_DocumentCompleteEvent) Handles AxWebBrowser1.DocumentComplete

@@ -57,7 +57,7 @@ Partial Public Class frmMaster
 
     Private Sub AxWebBrowser1_DownloadComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxWebBrowser1.DownloadComplete
         Dim surl As String = AxWebBrowser1.LocationURL()
-        Dim iPos As Integer = surl.IndexOf("frmlogin.htm", 1)
+        Dim iPos As Integer
 
         iPos = surl.IndexOf("msel.htm", 1)
         If iPos > 0 Then
@@ -258,7 +258,6 @@ Partial Public Class frmMaster
         ' 印刷終了
         AxWebBrowser1.Navigate(strPageAddr)
         Button4.Visible = False
-        Button4.Visible = False
     End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
@@ -329,7 +328,7 @@ NextCard: Next
         Dim PrtStr As String = ""
 
         ' The QR payload is the ID and password joined by "#".
-        PrtStr = motoID.ToString & "#" & motoPass
+        PrtStr = motoID & "#" & motoPass
         If PorM = 0 Then
             'pdfイメージはjpg
             PictType = ".jpg"

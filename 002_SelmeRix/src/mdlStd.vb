@@ -485,12 +485,10 @@ Module mdlStd
       '~~~<Function Declaration>
       '~~~<Variable Declaration> 
       Dim lngFuncRes As Short = -1
-      Dim blnIsExist As Boolean = False
 
       Try
          '~~~<DEF>
          Dim objIniFile As StringBuilder = New StringBuilder(512)
-         Dim strKeys() As String = New String(3) {}
 
          If System.IO.File.Exists(pbl_strIniFilePath) = False Then
             '初期化時には ini が存在しない。
@@ -612,7 +610,6 @@ Module mdlStd
    Public Function SaveIniFile() As Short
       '~~~<Function Declaration>
       '~~~<Variable Declaration> 
-      Dim strKeys() As String = New String(2) {}
       Dim lngFuncRes As Short = -1
 
       ' If a value passed to WritePrivateProfileString is Nothing, the profile API removes that
@@ -730,7 +727,7 @@ Module mdlStd
          ' With no stored ShopNo, GetSetting returns "" and Convert.ToInt32 throws. The call then
          ' returns -1 with both ref arguments unchanged.
          ref_intShopNo = Convert.ToInt32(GetSetting(pbl_strAppNameDefault, "Settings", "ShopNo", ""))
-         ref_strPass = CType(GetSetting(pbl_strAppNameDefault, "Settings", "Password", ""), String)
+         ref_strPass = GetSetting(pbl_strAppNameDefault, "Settings", "Password", "")
 
          lngFuncRes = 1
 
