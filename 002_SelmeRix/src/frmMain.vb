@@ -20,8 +20,6 @@ Public Class frmMain
     Dim pbl_clsTC As New clsTimeCard
     Public pbl_clsErr As New clsError
 
-    Dim Ax As AxSHDocVw.AxWebBrowser
-
     Dim HokaPg As Boolean = False
     Dim flgAcc As Boolean = False
 
@@ -65,8 +63,7 @@ Public Class frmMain
             End Try
         End If
 
-        Ax = AxWebBrowser1
-        Ax.Navigate(HPTaiki)
+        AxWebBrowser1.Navigate(HPTaiki)
         TextBox1.Text = ""
         TextBox1.Focus()
         If pbl_blnIsEnableTransfer = False Then
@@ -79,7 +76,7 @@ Public Class frmMain
 
     Private Sub AxWebBrowser1_NavigateError(ByVal sender As Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_NavigateErrorEvent) Handles AxWebBrowser1.NavigateError
         MsgBox("インターネットの接続ができないか、もしくはサーバーに問題が発生しています。パソコン側にデータを保存します。")
-        Ax.Navigate(pbl_strAppPath & "\taiki.htm")
+        AxWebBrowser1.Navigate(pbl_strAppPath & "\taiki.htm")
         ' Nothing in this form resets flgAcc, so every later scan in this session is saved
         ' locally.
         flgAcc = True
@@ -258,8 +255,8 @@ Public Class frmMain
 
         ' The intervals set below are overridden when DocumentComplete handles the reloaded page,
         ' because that event fires after this handler returns.
-        Ax.Navigate(HPTaiki)
-        Ax.Refresh2(3) 'キャッシュクリア
+        AxWebBrowser1.Navigate(HPTaiki)
+        AxWebBrowser1.Refresh2(3) 'キャッシュクリア
 
         If HokaPg = True Then
             Timer1.Interval = 1000
@@ -267,7 +264,7 @@ Public Class frmMain
             Timer1.Interval = 60000
         End If
         Timer1.Enabled = True
-        Ax.Navigate(HPTaiki)
+        AxWebBrowser1.Navigate(HPTaiki)
 
     End Sub
 
