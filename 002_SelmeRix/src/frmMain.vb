@@ -17,7 +17,7 @@ Public Class frmMain
 
     Friend WithEvents Document As mshtml.HTMLDocument
 
-    Dim pbl_clsTC As New clsTimeCard
+    Dim prv_clsTC As New clsTimeCard
     Public pbl_clsErr As New clsError
 
     Dim HokaPg As Boolean = False
@@ -101,9 +101,9 @@ Public Class frmMain
             Label1.Text = "QRコードを解析しています"
             Label1.Refresh()
 
-            pbl_clsTC.pbl_ReceivedData = TextBox1.Text
+            prv_clsTC.pbl_ReceivedData = TextBox1.Text
 
-            intResult = pbl_clsTC.AnalyseQrData()
+            intResult = prv_clsTC.AnalyseQrData()
 
             ' Only a result of 1 from AnalyseQrData is accepted as valid QR data.
             Select Case intResult
@@ -115,8 +115,8 @@ Public Class frmMain
 
             'HPの場合
             If flgAcc = False Then
-                LoginID = clsEncode.EncryptString(Trim(pbl_clsTC.pbl_MemberNo), clsEncode.MakeKeypt())
-                LoginPass = clsEncode.EncryptString(Trim(pbl_clsTC.pbl_MemberPassword), clsEncode.MakeKeypt())
+                LoginID = clsEncode.EncryptString(Trim(prv_clsTC.pbl_MemberNo), clsEncode.MakeKeypt())
+                LoginPass = clsEncode.EncryptString(Trim(prv_clsTC.pbl_MemberPassword), clsEncode.MakeKeypt())
 
                 strURL = HPAdress & "?id=" & LoginID & "&pass=" & LoginPass & "&moto=" & MotoMise
 
@@ -126,8 +126,8 @@ Public Class frmMain
 
             Else
                 'ローカルの場合
-                LoginID = clsEncode.EncryptString(Trim(pbl_clsTC.pbl_MemberNo), "YOUR_LOCAL_KEY")
-                LoginPass = clsEncode.EncryptString(Trim(pbl_clsTC.pbl_MemberPassword), "YOUR_LOCAL_KEY")
+                LoginID = clsEncode.EncryptString(Trim(prv_clsTC.pbl_MemberNo), "YOUR_LOCAL_KEY")
+                LoginPass = clsEncode.EncryptString(Trim(prv_clsTC.pbl_MemberPassword), "YOUR_LOCAL_KEY")
                 ' The value 99 means no punch type was chosen. If it is still 99 after the dialog,
                 ' nothing is written.
                 Daksel = 99
