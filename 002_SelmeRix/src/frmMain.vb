@@ -42,7 +42,7 @@ Public Class frmMain
         Dim objProcess As System.Diagnostics.Process
 
         '指定されたプロセスのオブジェクトを作成
-        objProcessList = System.Diagnostics.Process.GetProcesses()
+        objProcessList = System.Diagnostics.Process.GetProcessesByName("ITBCDATA")
         Dim flgJunien As Boolean = False
 
         ' The reader is launched only when no ITBCDATA process is running, so reopening the form
